@@ -11,13 +11,12 @@ Imports Microsoft.Office.Interop
 Imports Microsoft.Office.Tools.Ribbon
 Public Class RibbonMain
     Private Sub btnQuickOpen_Click(sender As Object, e As RibbonControlEventArgs) Handles btnQuickOpen.Click
-        ' Any exception from the dialog, the import or the open is swallowed here, so the user
-        ' sees no message.
         Try
             'Workaround: For 64 bit machine
             OpenWorkBook(True)
 
         Catch ex As Exception
+            MsgBox(ex.Message, vbExclamation)
         End Try
     End Sub
 
@@ -27,6 +26,7 @@ Public Class RibbonMain
             SaveAsWorkBook()
 
         Catch ex As Exception
+            MsgBox(ex.Message, vbExclamation)
         End Try
     End Sub
 
@@ -35,6 +35,7 @@ Public Class RibbonMain
             'Workaround: For 64 bit machine
             OpenWorkBook(True)
         Catch ex As Exception
+            MsgBox(ex.Message, vbExclamation)
         End Try
     End Sub
 
@@ -43,6 +44,7 @@ Public Class RibbonMain
             'Workaround: For 64 bit machine
             SaveAsWorkBook()
         Catch ex As Exception
+            MsgBox(ex.Message, vbExclamation)
         End Try
     End Sub
 

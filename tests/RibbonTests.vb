@@ -42,7 +42,7 @@ Public Class RibbonTests
                                    Dim form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
                                    If form Is Nothing Then Return
                                    timer.Dispose()
-                                   Dim control = form.Controls.Find(field, True)(0)
+                                   Dim control = If(field Is Nothing, form, form.Controls.Find(field, True)(0))
                                    offered = control.Text
                                    If field = "DocName" Then form.Controls.Find("Case", True)(0).Text = caseId
                                    control.Text = value
@@ -76,6 +76,10 @@ Public Class RibbonTests
         Click("BtnSaveAs")
         AssertActive(Path.Combine(store, "7", "Q1_1.xlsx"), 1)
         Assert.That(Directory.GetFiles(FileIO.GetTempFolder()), [Is].Empty)
+        oApp.ActiveWorkbook.Close()
+        Answer(Nothing, "")
+        Click("BtnSaveAs")
+        Assert.That(offered, [Is].EqualTo("LegalExcel"))
     End Sub
 
     <Test>
